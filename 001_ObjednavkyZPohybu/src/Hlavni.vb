@@ -45,8 +45,8 @@ Public Class Hlavni
         If Not Directory.Exists("xml") Then
             Directory.CreateDirectory("xml")
         End If
-        If Not Directory.Exists("xml\response") Then
-            Directory.CreateDirectory("xml\response")
+        If Not Directory.Exists("xml/response") Then
+            Directory.CreateDirectory("xml/response")
         End If
         If Not Directory.Exists("data") Then
             Directory.CreateDirectory("data")

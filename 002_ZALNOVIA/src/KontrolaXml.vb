@@ -42,40 +42,40 @@ Public Class KontrolaXml
 
             ' Each argument is wrapped in Chr(34) so that a name, password or path with spaces
             ' stays one argument. The ini path must match what DejIni wrote for the same name.
-            cmdString = "/XML " + Chr(34) + nameUziv + Chr(34) + " " + Chr(34) + passUziv + Chr(34) + " " + Chr(34) + System.IO.Directory.GetCurrentDirectory() + "\xml\" + xlName + ".ini" + Chr(34)
+            cmdString = "/XML " + Chr(34) + nameUziv + Chr(34) + " " + Chr(34) + passUziv + Chr(34) + " " + Chr(34) + System.IO.Directory.GetCurrentDirectory() + "/xml/" + xlName + ".ini" + Chr(34)
 
             Dim myProcess = System.Diagnostics.Process.Start(pathPohoda + "\pohoda.exe", cmdString)
             ' The response is read only after the import process has exited. The ini is deleted
             ' only after that as well.
             myProcess.WaitForExit()
             myProcess.Close()
-            If System.IO.File.Exists(System.IO.Directory.GetCurrentDirectory + "\xml\" + xlName + ".ini") Then
-                System.IO.File.Delete(System.IO.Directory.GetCurrentDirectory + "\xml\" + xlName + ".ini")
+            If System.IO.File.Exists(System.IO.Directory.GetCurrentDirectory + "/xml/" + xlName + ".ini") Then
+                System.IO.File.Delete(System.IO.Directory.GetCurrentDirectory + "/xml/" + xlName + ".ini")
             End If
-            If System.IO.File.Exists(System.IO.Directory.GetCurrentDirectory + "\xml\response\" + xlName + ".xml.tmp") Then
-                If System.IO.File.Exists(System.IO.Directory.GetCurrentDirectory + "\xml\response\" + xlName + ".xml") Then
-                    System.IO.File.Delete(System.IO.Directory.GetCurrentDirectory + "\xml\response\" + xlName + ".xml")
+            If System.IO.File.Exists(System.IO.Directory.GetCurrentDirectory + "/xml/response/" + xlName + ".xml.tmp") Then
+                If System.IO.File.Exists(System.IO.Directory.GetCurrentDirectory + "/xml/response/" + xlName + ".xml") Then
+                    System.IO.File.Delete(System.IO.Directory.GetCurrentDirectory + "/xml/response/" + xlName + ".xml")
                 End If
-                Rename(System.IO.Directory.GetCurrentDirectory + "\xml\response\" + xlName + ".xml.tmp", System.IO.Directory.GetCurrentDirectory + "\xml\response\" + xlName + ".xml")
+                Rename(System.IO.Directory.GetCurrentDirectory + "/xml/response/" + xlName + ".xml.tmp", System.IO.Directory.GetCurrentDirectory + "/xml/response/" + xlName + ".xml")
             End If
 
             ' With doData the response is moved into the data folder, and the check below reads it
             ' from there.
             If doData Then 'pokud nahr souboru carky, je tak prejmenuji a ulozim
-                If System.IO.File.Exists(System.IO.Directory.GetCurrentDirectory + "\xml\response\" + xlName + ".xml") Then
-                    If System.IO.File.Exists(System.IO.Directory.GetCurrentDirectory + "\data\" + xlName + ".xml") Then
-                        System.IO.File.Delete(System.IO.Directory.GetCurrentDirectory + "\data\" + xlName + ".xml")
+                If System.IO.File.Exists(System.IO.Directory.GetCurrentDirectory + "/xml/response/" + xlName + ".xml") Then
+                    If System.IO.File.Exists(System.IO.Directory.GetCurrentDirectory + "/data/" + xlName + ".xml") Then
+                        System.IO.File.Delete(System.IO.Directory.GetCurrentDirectory + "/data/" + xlName + ".xml")
                     End If
-                    System.IO.File.Move(System.IO.Directory.GetCurrentDirectory + "\xml\response\" + xlName + ".xml", System.IO.Directory.GetCurrentDirectory + "\data\" + xlName + ".xml")
+                    System.IO.File.Move(System.IO.Directory.GetCurrentDirectory + "/xml/response/" + xlName + ".xml", System.IO.Directory.GetCurrentDirectory + "/data/" + xlName + ".xml")
                 End If
             End If
 
             Dim kx As New KontrolaXml
             Dim ch As String = ""
             If doData Then
-                ch = kx.kontrolaXmlout(System.IO.Directory.GetCurrentDirectory + "\data\" + xlName + ".xml")
+                ch = kx.kontrolaXmlout(System.IO.Directory.GetCurrentDirectory + "/data/" + xlName + ".xml")
             Else
-                ch = kx.kontrolaXmlout(System.IO.Directory.GetCurrentDirectory + "\xml\response\" + xlName + ".xml")
+                ch = kx.kontrolaXmlout(System.IO.Directory.GetCurrentDirectory + "/xml/response/" + xlName + ".xml")
             End If
 
             ' Err is set only on an error or an exception, so a successful import returns Nothing
@@ -93,13 +93,13 @@ Public Class KontrolaXml
     ''' the same xml folder, and responses go to xml\response.
     ''' </summary>
     Public Sub DejIni(iniName As String, database As String)
-        If System.IO.File.Exists(System.IO.Directory.GetCurrentDirectory + "\xml\" + iniName + ".ini") Then
-            System.IO.File.Delete(System.IO.Directory.GetCurrentDirectory + "\xml\" + iniName + ".ini")
+        If System.IO.File.Exists(System.IO.Directory.GetCurrentDirectory + "/xml/" + iniName + ".ini") Then
+            System.IO.File.Delete(System.IO.Directory.GetCurrentDirectory + "/xml/" + iniName + ".ini")
         End If
-        Using f As IO.StreamWriter = New IO.StreamWriter(System.IO.Directory.GetCurrentDirectory + "\xml\" + iniName + ".ini")
+        Using f As IO.StreamWriter = New IO.StreamWriter(System.IO.Directory.GetCurrentDirectory + "/xml/" + iniName + ".ini")
             f.WriteLine("[XML]")
-            f.WriteLine("input_xml=" + System.IO.Directory.GetCurrentDirectory + "\xml\" + iniName + ".xml")
-            f.WriteLine("response_dir=" + System.IO.Directory.GetCurrentDirectory + "\xml\response")
+            f.WriteLine("input_xml=" + System.IO.Directory.GetCurrentDirectory + "/xml/" + iniName + ".xml")
+            f.WriteLine("response_dir=" + System.IO.Directory.GetCurrentDirectory + "/xml/response")
             f.WriteLine("database=" + database)
             f.WriteLine("check_duplicity=0")
             f.WriteLine("action_after_processing=1")

@@ -41,7 +41,7 @@ Public Class NactiStrZak
         Dim settingsStr As New XmlWriterSettings()
         settingsStr.Indent = True
         Try
-            Using wrStr As XmlWriter = XmlWriter.Create(Directory.GetCurrentDirectory() & "\xml\" & nazevImportu & ".xml", settingsStr)
+            Using wrStr As XmlWriter = XmlWriter.Create(Directory.GetCurrentDirectory() & "/xml/" & nazevImportu & ".xml", settingsStr)
                 wrStr.WriteStartDocument()
                 ' Later elements pass Nothing as the namespace, so the writer resolves "dat" and
                 ' "lst" from the declarations on this root element. These declarations must stay
@@ -76,7 +76,7 @@ Public Class NactiStrZak
         Dim settingsZak As New XmlWriterSettings()
         settingsZak.Indent = True
         Try
-            Using wrZak As XmlWriter = XmlWriter.Create(Directory.GetCurrentDirectory() & "\xml\" & nazevImportu2 & ".xml", settingsZak)
+            Using wrZak As XmlWriter = XmlWriter.Create(Directory.GetCurrentDirectory() & "/xml/" & nazevImportu2 & ".xml", settingsZak)
                 wrZak.WriteStartDocument()
                 wrZak.WriteStartElement("dat", "dataPack", "http://www.stormware.cz/schema/version_2/data.xsd")
                 wrZak.WriteAttributeString("xmlns", "typ", Nothing, "http://www.stormware.cz/schema/version_2/type.xsd")
@@ -119,8 +119,8 @@ Public Class NactiStrZak
         Dim indxStr As Integer = 0
         Dim inames As String = "strediska"
 
-        If IO.File.Exists(Directory.GetCurrentDirectory() & "\data\" & inames & ".xml") Then
-            Using reader As XmlReader = XmlReader.Create(Directory.GetCurrentDirectory() & "\data\" & inames & ".xml")
+        If IO.File.Exists(Directory.GetCurrentDirectory() & "/data/" & inames & ".xml") Then
+            Using reader As XmlReader = XmlReader.Create(Directory.GetCurrentDirectory() & "/data/" & inames & ".xml")
                 While reader.Read()
                     If reader.NodeType = XmlNodeType.Element Then
                         ' The match is on the prefixed name, so the returned file must use the
@@ -147,8 +147,8 @@ Public Class NactiStrZak
         Dim indxZak As Integer = 0
         Dim inames As String = "zakazky"
 
-        If IO.File.Exists(Directory.GetCurrentDirectory() & "\data\" & inames & ".xml") Then
-            Using reader As XmlReader = XmlReader.Create(Directory.GetCurrentDirectory() & "\data\" & inames & ".xml")
+        If IO.File.Exists(Directory.GetCurrentDirectory() & "/data/" & inames & ".xml") Then
+            Using reader As XmlReader = XmlReader.Create(Directory.GetCurrentDirectory() & "/data/" & inames & ".xml")
                 Dim contrdsc As Boolean = False
                 Dim number As Boolean = False
                 Dim numberReq As Boolean = False

@@ -1,0 +1,3 @@
+Public Class ViewAdresa
+    Inherits Form
+End Class
