@@ -82,9 +82,27 @@ Public Class Pracoviste
         GetType(Hlavni).GetMethod(nazev, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(Hlavni, {Hlavni, If(e, EventArgs.Empty)})
     End Sub
 
+    ''' <summary>
+    ''' Loads addresses and warehouses, then the movements of Výdejka and Prodejka in HLAVNI from
+    ''' 1 to 15 December 2026, as the user does it.
+    ''' </summary>
+    Public Sub NactiPohyby()
+        Hlavni.BNacti.PerformClick()
+        Cekej(Function() Hlasky.Count > 0)
+        Hlasky.Clear()
+        Hlavni.CBSklad.Text = "HLAVNI"
+        Hlavni.ChLBDokl.SetItemChecked(0, True)
+        Hlavni.ChLBDokl.SetItemChecked(3, True)
+        Hlavni.DTOd.Value = New Date(2026, 12, 1)
+        Hlavni.DTDo.Value = New Date(2026, 12, 15)
+        Hlavni.BLoadFile.PerformClick()
+        Cekej(Function() Hlavni.Enabled)
+    End Sub
+
     Public Sub Dispose() Implements IDisposable.Dispose
         Hodiny.Stop()
-        If Not Hlavni.IsDisposed Then Hlavni.Close()
+        If Hlavni.Visible Then Hlavni.Close()
+        ObjednavkyZPohybu.My.MyProject.Forms.Hlavni = Nothing
         Application.DoEvents()
         Directory.SetCurrentDirectory(puvodni)
     End Sub

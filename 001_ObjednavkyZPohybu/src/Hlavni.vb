@@ -154,6 +154,7 @@ Public Class Hlavni
     Private Sub DejZas_EndDejZas(zasoby As List(Of DataZasoby), chyba As String) Handles dejZasob.EndDejZas
         If chyba <> "" Then
             MessageBox.Show(chyba, "Chyba", MessageBoxButtons.OK, MessageBoxIcon.Error)
+            Me.Enabled = True
             Exit Sub
         End If
 
@@ -191,6 +192,7 @@ Public Class Hlavni
     Private Sub End_DejPohyby(pohyby As List(Of DataPohybu), chyba As String) Handles dejPoh.EndDejPohyby
         If chyba <> "" Then
             MessageBox.Show(chyba, "Chyba", MessageBoxButtons.OK, MessageBoxIcon.Error)
+            Me.Enabled = True
             Exit Sub
         End If
 
@@ -202,7 +204,7 @@ Public Class Hlavni
         LPolozek.Text = GVData.Rows.Count
         BObjednej.Enabled = True
         Activate()
-        ' This is the only place that re-enables the form after BLoadFile_Click disabled it.
+        ' Re-enables the form that BLoadFile_Click disabled, as the error paths above do.
         Me.Enabled = True
         GVData.Select()
     End Sub
