@@ -60,4 +60,21 @@ Public Class ProgramTests
             Assert.Equal("PRODEJNA", p.Hlavni.CBSklad.Text)
         End Using
     End Sub
+    <Fact>
+    Public Sub NactiStrZakReturnsCentresAndContractsOfTheUnit()
+        Using p As New Pracoviste()
+            Dim nacitac As New NactiStrZak
+            Dim strediska As String(,) = Nothing, zakazky As String(,) = Nothing, chyba As String = "?"
+            AddHandler nacitac.DejData, Sub(s, z, ch)
+                                            strediska = s
+                                            zakazky = z
+                                            chyba = ch
+                                        End Sub
+            nacitac.f(p.Hlavni.PathPohoda, "", Pracoviste.Databaze, "uzivatel", "")
+            Assert.True(p.Cekej(Function() strediska IsNot Nothing))
+            Assert.Null(chyba)
+            Assert.Equal({"1", "STR01", "Prodejna Praha", "2", "STR02", "E-shop"}, Enumerable.Range(0, 2).SelectMany(Function(i) {strediska(0, i), strediska(1, i), strediska(2, i)}))
+            Assert.Equal({"2", "ZAK002", "Vybavení kanceláře"}, {zakazky(0, 1), zakazky(1, 1), zakazky(2, 1)})
+        End Using
+    End Sub
 End Class
