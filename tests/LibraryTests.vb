@@ -75,8 +75,8 @@ Public Class LibraryTests
             IO.Directory.SetCurrentDirectory(dir)
             ' The library turns "." into "," before converting, as for a decimal-comma culture.
             Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("cs-CZ")
-            ' Written through the same relative path the library reads, fields 0 id, 5 and 6.
-            IO.File.WriteAllLines("Data\pol_obj.txt", {"1;;;;;5;5", "2;;;;;5;3", "3;;;;;1;2", "3;;;;;4;2",
+            ' Data/pol_obj.txt in the working folder, fields 0 id, 5 and 6.
+            IO.File.WriteAllLines("Data/pol_obj.txt", {"1;;;;;5;5", "2;;;;;5;3", "3;;;;;1;2", "3;;;;;4;2",
                                                        "4;;;;;1;2", "5;;;;;2.5;10", "5;;;;;0;Text"})
             ' Columns: id, mark, handled. Row 4 is handled.
             Dim grid As New DataGridView With {.ColumnCount = 3}

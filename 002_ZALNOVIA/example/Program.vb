@@ -1,7 +1,7 @@
 ' Example for callers of the ZALNOVIA library. Run it from the folder that holds the data:
 '   example file <type> <path> [sheet] [firstRow]   type 1 Excel sheet by name, 2 .xls/.xlsx, 3 CSV (';', windows-1250)
 '   example pohoda <pohodaDir> <ic> <database> <user> <password>   cost centres and contracts
-'   example colors                                  colours for Data\pol_obj.txt
+'   example colors                                  colours for Data/pol_obj.txt
 Module Program
     ' BackgroundWorker events fire on a pool thread in a console program, so Main waits here.
     Private ReadOnly done As New ManualResetEvent(False)
@@ -9,6 +9,9 @@ Module Program
     Function Main(args As String()) As Integer
         ' The library turns "2.5" into "2,5" before converting, so it expects a decimal-comma culture.
         Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("cs-CZ")
+        ' No WinForms synchronization context: the library's forms would install one on this
+        ' thread and the workers' completed events would wait for a message loop that never runs.
+        WindowsFormsSynchronizationContext.AutoInstall = False
         Select Case If(args.Length > 0, args(0), "")
             Case "file" : If args.Length < 3 Then Return Usage()
                 LoadAFile(CInt(args(1)), args(2), If(args.Length > 3, args(3), ""), If(args.Length > 4, CInt(args(4)), 1))

@@ -294,14 +294,14 @@ End Class
 Public Class LVColor
 
     ''' <summary>
-    ''' For each grid row the file Data\pol_obj.txt is read again from the start. Lines whose field
+    ''' For each grid row the file Data/pol_obj.txt is read again from the start. Lines whose field
     ''' 0 equals the idObj cell are compared on fields 5 and 6.
     ''' </summary>
     Public Sub NastavColorRow(ByRef gvData As DataGridView, idObj As Integer, kFakturaci As Integer, vyrizeno As Integer)
         ' Count - 2 leaves out the last grid row, which is the new-row entry when the grid allows
         ' adding rows.
         For row = 0 To gvData.Rows.Count - 2
-            Using reader As New System.IO.StreamReader("Data\pol_obj.txt")
+            Using reader As New System.IO.StreamReader("Data/pol_obj.txt")
                 Dim cc As Integer = 0
                 Dim ikrit As Boolean = False
                 Dim nokrit As Boolean = False
