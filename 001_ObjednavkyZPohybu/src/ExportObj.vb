@@ -13,7 +13,7 @@ Public Class ExportObj
         With Hlavni
             Using wr As XmlWriter = NovyDataPack(nazevImportu, .IcZak)
                 For Each dodavatel As String In .CHLBDod.CheckedItems
-                    Dim radky = .GVData.Rows.Cast(Of DataGridViewRow).Where(Function(r) r.Cells(.Dod).Value = dodavatel AndAlso Val(r.Cells(.Objednat).Value) > 0).ToList()
+                    Dim radky = .GVData.Rows.Cast(Of DataGridViewRow).Where(Function(r) r.Cells(.Dod).Value = dodavatel AndAlso CDbl(r.Cells(.Objednat).Value) > 0).ToList()
                     ' A supplier with nothing to order gets no order.
                     If radky.Count = 0 Then Continue For
                     wr.WriteStartElement("dat", "dataPackItem", Nothing)
@@ -31,7 +31,7 @@ Public Class ExportObj
                     wr.WriteStartElement("ord", "orderDetail", Nothing)
                     For Each rw In radky
                         wr.WriteStartElement("ord", "orderItem", Nothing)
-                        wr.WriteElementString("ord", "quantity", Nothing, Str(Val(rw.Cells(.Objednat).Value)).Trim())
+                        wr.WriteElementString("ord", "quantity", Nothing, Str(CDbl(rw.Cells(.Objednat).Value)).Trim())
                         wr.WriteStartElement("ord", "stockItem", Nothing)
                         wr.WriteStartElement("typ", "store", Nothing)
                         wr.WriteElementString("typ", "ids", Nothing, .CBSklad.Text)
