@@ -43,6 +43,13 @@ Module Pohoda
         Return p.Replace("\"c, Path.DirectorySeparatorChar)
     End Function
 
+    ''' <summary>
+    ''' The text of the first element below e with that local name (a filter or a field), or Nothing.
+    ''' </summary>
+    Private Function Hodnota(e As XElement, nazev As String) As String
+        Return e.Descendants().Where(Function(x) x.Name.LocalName = nazev).Select(Function(x) x.Value).FirstOrDefault()
+    End Function
+
     Private Function Radky(jednotka As String, seznam As String) As List(Of String())
         Dim soubor As String = Path.Combine(jednotka, seznam & ".txt")
         If Not File.Exists(soubor) Then Return New List(Of String())
@@ -55,8 +62,7 @@ Module Pohoda
     ''' </summary>
     Private Function Odpovez(item As XElement, jednotka As String) As XElement
         Dim pozadavek As XElement = item.Elements().First()
-        Dim filtr = Function(nazev As String) pozadavek.Descendants().Where(Function(x) x.Name.LocalName = nazev).Select(Function(x) x.Value).FirstOrDefault()
-        Dim sklad As String = filtr("storage")
+        Dim sklad As String = Hodnota(pozadavek, "storage")
         Dim obsah As XElement
         Select Case pozadavek.Name.LocalName
             Case "listCentreRequest"
@@ -98,7 +104,7 @@ Module Pohoda
                                 </stk:stockHeader></lStk:stock> %>
                         </lStk:listStock>
             Case "listMovementRequest"
-                Dim od As String = If(filtr("dateFrom"), ""), doDne As String = If(filtr("dateTill"), "9999"), agenda As String = filtr("agenda")
+                Dim od As String = If(Hodnota(pozadavek, "dateFrom"), ""), doDne As String = If(Hodnota(pozadavek, "dateTill"), "9999"), agenda As String = Hodnota(pozadavek, "agenda")
                 obsah = <lst:listMovement version="2.0">
                             <%= From r In Radky(jednotka, "pohyby")
                                 Where r(0) >= od AndAlso r(0) <= doDne AndAlso (agenda Is Nothing OrElse r(1) = agenda) AndAlso (sklad Is Nothing OrElse r(2) = sklad) Select
@@ -126,17 +132,16 @@ Module Pohoda
     ''' A partner missing from the address book or a stock code missing from the store refuses it whole.
     ''' </summary>
     Private Function PridejObjednavku(order As XElement, jednotka As String) As String
-        Dim hodnota = Function(e As XElement, nazev As String) e.Descendants().Where(Function(x) x.Name.LocalName = nazev).Select(Function(x) x.Value).FirstOrDefault()
-        Dim partner As String = hodnota(order.Descendants().First(Function(x) x.Name.LocalName = "partnerIdentity"), "id")
+        Dim partner As String = Hodnota(order.Descendants().First(Function(x) x.Name.LocalName = "partnerIdentity"), "id")
         If Not Radky(jednotka, "adresy").Any(Function(r) r(0) = partner) Then Return "Partner " & partner & " není v adresáři."
         Dim objednavky As List(Of String()) = Radky(jednotka, "objednavky")
         Dim cislo As Integer = objednavky.Select(Function(r) r(0)).Distinct().Count() + 1
         Dim nove As New List(Of String)
         For Each polozka In order.Descendants().Where(Function(x) x.Name.LocalName = "orderItem")
-            Dim sklad As String = hodnota(polozka.Descendants().First(Function(x) x.Name.LocalName = "store"), "ids")
-            Dim kod As String = hodnota(polozka.Descendants().Last(Function(x) x.Name.LocalName = "stockItem"), "ids")
+            Dim sklad As String = Hodnota(polozka.Descendants().First(Function(x) x.Name.LocalName = "store"), "ids")
+            Dim kod As String = Hodnota(polozka.Descendants().Last(Function(x) x.Name.LocalName = "stockItem"), "ids")
             If Not Radky(jednotka, "zasoby").Any(Function(r) r(1) = sklad AndAlso r(2) = kod) Then Return "Zásoba " & kod & " není na skladu " & sklad & "."
-            nove.Add(String.Join(";", cislo, partner, sklad, kod, hodnota(polozka, "quantity"), hodnota(order, "intNote")))
+            nove.Add(String.Join(";", cislo, partner, sklad, kod, Hodnota(polozka, "quantity"), Hodnota(order, "intNote")))
         Next
         File.AppendAllLines(Path.Combine(jednotka, "objednavky.txt"), nove)
         Return ""
