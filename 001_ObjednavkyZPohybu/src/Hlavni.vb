@@ -94,7 +94,7 @@ Public Class Hlavni
             .Columns(6).ReadOnly = True
             CisDod = 6
             .RowHeadersWidth = 15
-            .RowTemplate.Height = 18
+            .RowTemplate.Height = 19
             .CellBorderStyle = DataGridViewCellBorderStyle.SunkenHorizontal
             .ColumnHeadersHeight = 20
             .MultiSelect = False
