@@ -8,6 +8,7 @@ Public Class LibraryTests
     <Xunit.InlineData(3, "orders.csv", "", 1, "Kód;Název;Počet|1;Šroub;5|2;Matice;3")>
     <Xunit.InlineData(3, "orders.csv", "", 2, "1;Šroub;5|2;Matice;3")>
     <Xunit.InlineData(2, "orders.xlsx", "", 2, "1;Šroub;5|2;Matice;3")>
+    <Xunit.InlineData(2, "orders.XLS", "", 2, "1;Šroub;5|2;Matice;3")>
     <Xunit.InlineData(1, "orders.xlsx", "Orders", 2, "1;Šroub;5|2;Matice;3")>
     <Xunit.InlineData(1, "orders.xlsx", "Notes", 2, "c;d")>
     Public Sub NactiFile_KeepsRowsFromFirstRow(type As Integer, name As String, sheet As String, firstRow As Integer, expected As String)
@@ -18,6 +19,7 @@ Public Class LibraryTests
             IO.File.WriteAllText(IO.Path.Combine(dir, "orders.csv"), "Kód;Název;Počet" & vbCrLf & "1;Šroub;5" & vbCrLf &
                                  "bez oddělovače" & vbCrLf & "2;Matice;3" & vbCrLf, Text.Encoding.GetEncoding(1250))
             WriteXlsx(IO.Path.Combine(dir, "orders.xlsx"), "Kód;Název;Počet|1;Šroub;5|2;Matice;3", "a;b|c;d")
+            WriteXls(IO.Path.Combine(dir, "orders.XLS"), "Kód;Název;Počet|1;Šroub;5|2;Matice;3")
 
             Dim file = IO.Path.Combine(dir, name)
             Dim loader As New ZALNOVIA.LoadFile(file, Nothing)
@@ -59,9 +61,50 @@ Public Class LibraryTests
         End Using
     End Sub
 
+    ' An old-format (BIFF2) sheet holding the given rows: BOF, code page 1250, NUMBER and LABEL
+    ' cells, EOF.
+    Private Shared Sub WriteXls(path As String, rows As String)
+        Dim cp = Text.Encoding.GetEncoding(1250)
+        Using w As New IO.BinaryWriter(IO.File.Create(path))
+            Dim rec = Sub(id As Short, data As Byte())
+                          w.Write(id) : w.Write(CShort(data.Length)) : w.Write(data)
+                      End Sub
+            rec(9, New Byte() {2, 0, &H10, 0})
+            rec(&H42, BitConverter.GetBytes(1250S))
+            For r = 0 To rows.Split("|"c).Length - 1
+                Dim cells = rows.Split("|"c)(r).Split(";"c)
+                For c = 0 To cells.Length - 1
+                    Dim cell = BitConverter.GetBytes(CShort(r)).Concat(BitConverter.GetBytes(CShort(c))).Concat(New Byte() {0, 0, 0})
+                    If IsNumeric(cells(c)) Then
+                        rec(3, cell.Concat(BitConverter.GetBytes(CDbl(cells(c)))).ToArray())
+                    Else
+                        rec(4, cell.Concat({CByte(cp.GetByteCount(cells(c)))}).Concat(cp.GetBytes(cells(c))).ToArray())
+                    End If
+                Next
+            Next
+            rec(10, New Byte() {})
+        End Using
+    End Sub
+
     Private Shared Sub Part(zip As IO.Compression.ZipArchive, name As String, xml As String)
         Using w As New IO.StreamWriter(zip.CreateEntry(name).Open())
             w.Write(xml)
+        End Using
+    End Sub
+
+    <Xunit.Fact>
+    Public Sub NactiFile_ReportsLockedCsvAsNotLoaded()
+        Using p As New Pracoviste()
+            IO.File.WriteAllText("orders.csv", "1;Šroub;5")
+            Dim loader As New ZALNOVIA.LoadFile("orders.csv", Nothing)
+            Dim ok As Boolean? = Nothing
+            AddHandler loader.DejData, Sub(d As Object, r As Integer, c As Integer, o As Boolean) ok = o
+            Using New IO.FileStream("orders.csv", IO.FileMode.Open, IO.FileAccess.Read, IO.FileShare.None)
+                Task.Run(Sub() loader.NactiFile(3, "orders.csv", "", 1, ";", "windows-1250")).Wait()
+                Xunit.Assert.True(p.Cekej(Function() ok.HasValue))
+            End Using
+            Xunit.Assert.False(ok)
+            Xunit.Assert.StartsWith("Nastala chyba: ", p.Hlasky.Single())
         End Using
     End Sub
 

@@ -20,6 +20,13 @@ Public Class MovementTests
             Assert.Equal({"Alfa Nářadí s.r.o.", "Beta Elektro a.s."}, p.Hlavni.CHLBDod.Items.Cast(Of String))
             Assert.Equal("4", p.Hlavni.LPolozek.Text)
             Assert.True(p.Hlavni.BObjednej.Enabled)
+            ' A movement request that can't be written is shown, and the window comes back.
+            Using New FileStream("xml/pohybyVYD.xml", FileMode.OpenOrCreate, FileAccess.Read, FileShare.None)
+                p.Hlavni.BLoadFile.PerformClick()
+                Assert.True(p.Cekej(Function() p.Hlasky.Count > 0))
+            End Using
+            Assert.StartsWith("Import neproběhl: pohybyVYD", p.Hlasky(0))
+            Assert.True(p.Cekej(Function() p.Hlavni.Enabled, 5))
         End Using
     End Sub
 

@@ -75,6 +75,13 @@ Public Class ProgramTests
             Assert.Null(chyba)
             Assert.Equal({"1", "STR01", "Prodejna Praha", "2", "STR02", "E-shop"}, Enumerable.Range(0, 2).SelectMany(Function(i) {strediska(0, i), strediska(1, i), strediska(2, i)}))
             Assert.Equal({"2", "ZAK002", "Vybavení kanceláře"}, {zakazky(0, 1), zakazky(1, 1), zakazky(2, 1)})
+            ' A centre request that can't be written is still reported when the contracts load.
+            Using New FileStream("xml/strediska.xml", FileMode.OpenOrCreate, FileAccess.Read, FileShare.None)
+                chyba = "?"
+                nacitac.f(p.Hlavni.PathPohoda, "", Pracoviste.Databaze, "uzivatel", "")
+                Assert.True(p.Cekej(Function() chyba <> "?"))
+            End Using
+            Assert.StartsWith("Import neproběhl: strediska", chyba)
         End Using
     End Sub
 End Class

@@ -385,9 +385,9 @@ Public Class Hlavni
 
     Private Sub NactiAdrSkl_DejData(p2dAdr As Object, p2dSkl As Object, p2dCle As Object, chyba As String) Handles nacitacAdrSkl.DejData
         ' Uložení proměnných
-        CBSklad.Items.Clear()
         ' Pokud není nejaká chyba pak se mohout zpracovat
         If chyba = "" Then
+            CBSklad.Items.Clear()
             p2dAdresa = p2dAdr
             p2dSklad = p2dSkl
 

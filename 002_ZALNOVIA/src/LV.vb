@@ -146,58 +146,59 @@ Public Class LoadFile
                 If volbaList = 2 Then 'pouziti pro XLS nebo XLSX soubory
                     Try
                         Dim excelReader As ExcelDataReader.IExcelDataReader
-                        Dim stream = File.Open(filePath, FileMode.Open, FileAccess.Read)
-                        If Path.GetExtension(filePath) = ".xls" Then
-                            excelReader = ExcelDataReader.ExcelReaderFactory.CreateBinaryReader(stream)
-                        Else
-                            excelReader = ExcelDataReader.ExcelReaderFactory.CreateOpenXmlReader(stream)
-                        End If
-                        Dim result = excelReader.AsDataSet()
-                        Dim cc As Integer = 0
-                        Dim ci As Integer = 0
-                        ' The first pass only counts rows to size the array. Reset rewinds the
-                        ' reader before the second pass. The column count comes from the first
-                        ' table only.
-                        Do While excelReader.Read()
-                            cc += 1
-                        Loop
-                        Dim maxCol As Integer = result.Tables(0).Columns.Count - 1
-                        excelReader.Reset()
-                        OutP(3) = maxCol
-                        Dim xoPole(maxCol, cc) As String
-                        Try
+                        Using stream = File.Open(filePath, FileMode.Open, FileAccess.Read)
+                            If Path.GetExtension(filePath).ToLower() = ".xls" Then
+                                excelReader = ExcelDataReader.ExcelReaderFactory.CreateBinaryReader(stream)
+                            Else
+                                excelReader = ExcelDataReader.ExcelReaderFactory.CreateOpenXmlReader(stream)
+                            End If
+                            Dim result = excelReader.AsDataSet()
+                            Dim cc As Integer = 0
+                            Dim ci As Integer = 0
+                            ' The first pass only counts rows to size the array. Reset rewinds the
+                            ' reader before the second pass. The column count comes from the first
+                            ' table only.
                             Do While excelReader.Read()
-                                    If (I >= e.Argument(2)) Then
-                                    Dim hasData = False
-                                    For c As Integer = 0 To maxCol
-                                        ' A Nothing field type marks an empty cell, which is
-                                        ' stored as "".
-                                        If excelReader.GetFieldType(c) Is Nothing Then
-                                            xoPole(c, ci) = ""
-                                        Else
-                                            hasData = True
-                                            xoPole(c, ci) = excelReader(c).ToString
-                                        End If
-                                    Next
-                                    ' A row with no data does not advance ci. Its slot is cleared
-                                    ' and the next row overwrites it.
-                                    If hasData = True Then
-                                        ci += 1
-                                    Else
-                                        For c As Integer = 0 To maxCol
-                                            xoPole(c, ci) = ""
-                                        Next
-                                    End If
-                                End If
-                                I += 1
+                                cc += 1
                             Loop
-                        Catch ex As Exception
-                            MessageBox.Show("Nastala chyba: " + ex.Message, "", MessageBoxButtons.OK, MessageBoxIcon.Error)
-                        End Try
-                        OutP(0) = xoPole
-                        OutP(1) = ci - 1
-                        OutP(2) = True
-                        excelReader.Close()
+                            Dim maxCol As Integer = result.Tables(0).Columns.Count - 1
+                            excelReader.Reset()
+                            OutP(3) = maxCol
+                            Dim xoPole(maxCol, cc) As String
+                            Try
+                                Do While excelReader.Read()
+                                        If (I >= e.Argument(2)) Then
+                                        Dim hasData = False
+                                        For c As Integer = 0 To maxCol
+                                            ' A Nothing field type marks an empty cell, which is
+                                            ' stored as "".
+                                            If excelReader.GetFieldType(c) Is Nothing Then
+                                                xoPole(c, ci) = ""
+                                            Else
+                                                hasData = True
+                                                xoPole(c, ci) = excelReader(c).ToString
+                                            End If
+                                        Next
+                                        ' A row with no data does not advance ci. Its slot is cleared
+                                        ' and the next row overwrites it.
+                                        If hasData = True Then
+                                            ci += 1
+                                        Else
+                                            For c As Integer = 0 To maxCol
+                                                xoPole(c, ci) = ""
+                                            Next
+                                        End If
+                                    End If
+                                    I += 1
+                                Loop
+                            Catch ex As Exception
+                                MessageBox.Show("Nastala chyba: " + ex.Message, "", MessageBoxButtons.OK, MessageBoxIcon.Error)
+                            End Try
+                            OutP(0) = xoPole
+                            OutP(1) = ci - 1
+                            OutP(2) = True
+                            excelReader.Close()
+                        End Using
                     Catch ex As Exception
                         MessageBox.Show("Nahlášena chyba:" + ex.Message, "", MessageBoxButtons.OK, MessageBoxIcon.Error)
                     End Try
@@ -207,52 +208,56 @@ Public Class LoadFile
                     Dim myOxO(,) As String
                     Dim Radka As Object
                     Dim Pole, cc, ci, softLine As Integer
-                    Using xReader As New StreamReader(filePath)
-                        Do While Not xReader.EndOfStream
-                            ' This pass uses the default encoding and only counts lines with more
-                            ' than one field, to size the array. Lines without a separator are
-                            ' skipped in both passes and do not advance I.
-                            Radka = xReader.ReadLine().Split(e.Argument(1))
-                            If Radka.length > 1 Then cc += 1
-                        Loop
-                    End Using
-                    softLine = 0
-                    ci = 0
-                    Using xxReader As New StreamReader(filePath, System.Text.Encoding.GetEncoding(e.Argument(9).ToString))
-                        ' The column count is taken from the first line only. Extra fields in
-                        ' later lines are ignored. A shorter line throws on Radka(Pole), which
-                        ' ends the loop and keeps the rows read so far.
-                        ci = xxReader.ReadLine().Split(e.Argument(1)).Count - 1
-                    End Using
-                    ReDim myOxO(ci, cc)
-                    OutP(3) = ci
                     Try
-                        Using yReader As New StreamReader(filePath, System.Text.Encoding.GetEncoding(e.Argument(9).ToString))
-                            Try
-                                Do While Not yReader.EndOfStream
-                                    Radka = yReader.ReadLine().Split(e.Argument(1))
-                                    If Radka.length > 1 Then
-                                        If I >= e.Argument(2) Then
-                                            For Pole = 0 To ci
-                                                myOxO(Pole, softLine) = Radka(Pole).ToString
-                                            Next
-                                            softLine += 1
-                                        End If
-                                        I += 1
-                                    End If
-                                Loop
-
-                            Catch EX As Exception
-                                MessageBox.Show("Nastala chyba: " + EX.Message, "", MessageBoxButtons.OK, MessageBoxIcon.Error)
-                            End Try
+                        Using xReader As New StreamReader(filePath)
+                            Do While Not xReader.EndOfStream
+                                ' This pass uses the default encoding and only counts lines with more
+                                ' than one field, to size the array. Lines without a separator are
+                                ' skipped in both passes and do not advance I.
+                                Radka = xReader.ReadLine().Split(e.Argument(1))
+                                If Radka.length > 1 Then cc += 1
+                            Loop
                         End Using
+                        softLine = 0
+                        ci = 0
+                        Using xxReader As New StreamReader(filePath, System.Text.Encoding.GetEncoding(e.Argument(9).ToString))
+                            ' The column count is taken from the first line only. Extra fields in
+                            ' later lines are ignored. A shorter line throws on Radka(Pole), which
+                            ' ends the loop and keeps the rows read so far.
+                            ci = xxReader.ReadLine().Split(e.Argument(1)).Count - 1
+                        End Using
+                        ReDim myOxO(ci, cc)
+                        OutP(3) = ci
+                        Try
+                            Using yReader As New StreamReader(filePath, System.Text.Encoding.GetEncoding(e.Argument(9).ToString))
+                                Try
+                                    Do While Not yReader.EndOfStream
+                                        Radka = yReader.ReadLine().Split(e.Argument(1))
+                                        If Radka.length > 1 Then
+                                            If I >= e.Argument(2) Then
+                                                For Pole = 0 To ci
+                                                    myOxO(Pole, softLine) = Radka(Pole).ToString
+                                                Next
+                                                softLine += 1
+                                            End If
+                                            I += 1
+                                        End If
+                                    Loop
+
+                                Catch EX As Exception
+                                    MessageBox.Show("Nastala chyba: " + EX.Message, "", MessageBoxButtons.OK, MessageBoxIcon.Error)
+                                End Try
+                            End Using
+                        Catch EX As Exception
+                            MessageBox.Show("Nastala chyba: " + EX.Message, "", MessageBoxButtons.OK, MessageBoxIcon.Error)
+                        End Try
+                        OutP(0) = myOxO
+                        ' softLine is the count of kept rows, so this is the last index.
+                        OutP(1) = softLine - 1
+                        OutP(2) = True
                     Catch EX As Exception
                         MessageBox.Show("Nastala chyba: " + EX.Message, "", MessageBoxButtons.OK, MessageBoxIcon.Error)
                     End Try
-                    OutP(0) = myOxO
-                    ' softLine is the count of kept rows, so this is the last index.
-                    OutP(1) = softLine - 1
-                    OutP(2) = True
                 End If
             End If
         Else

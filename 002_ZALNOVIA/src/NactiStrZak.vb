@@ -68,7 +68,7 @@ Public Class NactiStrZak
             chyba = kontrXml.VolejPohodu(nazevImportu, pathPohoda, nameUziv, passUziv, True)
         Catch ex As Exception
             ' Each export has its own Try, so a failure here still lets the contract request run.
-            ' The chyba variable keeps the value from the last step reached.
+            ' The contract step adds its error to this one and does not replace it.
             chyba = "Import neproběhl: " & nazevImportu & " " & ex.Message
         End Try
 
@@ -104,9 +104,14 @@ Public Class NactiStrZak
                 wrZak.Flush()
             End Using
             kontrXml.DejIni(nazevImportu2, database)
-            chyba = kontrXml.VolejPohodu(nazevImportu2, pathPohoda, nameUziv, passUziv, True)
+            Dim chybaZak As String = kontrXml.VolejPohodu(nazevImportu2, pathPohoda, nameUziv, passUziv, True)
+            If chyba = "" Then
+                chyba = chybaZak
+            ElseIf chybaZak <> "" Then
+                chyba = chyba & vbCrLf & chybaZak
+            End If
         Catch ex As Exception
-            chyba = "Import neproběhl: " & nazevImportu2 & " " & ex.Message
+            chyba = If(chyba = "", "", chyba & vbCrLf) & "Import neproběhl: " & nazevImportu2 & " " & ex.Message
         End Try
 
 

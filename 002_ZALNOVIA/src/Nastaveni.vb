@@ -58,14 +58,12 @@ Public Class Nastaveni
     End Sub
 
     Private Sub BOk_Click(sender As Object, e As EventArgs) Handles BOk.Click
-        ' Both arrays are saved before closing. Close also triggers FormClosed, which raises
-        ' CloseForm again, so CloseForm handlers run twice on OK.
+        ' Both arrays are saved before closing. Close triggers FormClosed, which raises CloseForm.
         Dim zpIn As New ZpracNast
         Dim retIni = SpojIni()
         Dim retNast = SpojNast()
         zpIn.SaveIni(retIni)
         zpIn.SaveNast(retNast)
-        RaiseEvent CloseForm()
         Me.Close()
 
     End Sub
@@ -81,6 +79,7 @@ Public Class Nastaveni
             HideSuperNast(True)
         End If
         passDialog.ok = False
+        passDialog.Dispose()
         Me.Enabled = True
     End Sub
 
