@@ -71,8 +71,9 @@ Public Class LibraryTests
                       End Sub
             rec(9, New Byte() {2, 0, &H10, 0})
             rec(&H42, BitConverter.GetBytes(1250S))
-            For r = 0 To rows.Split("|"c).Length - 1
-                Dim cells = rows.Split("|"c)(r).Split(";"c)
+            Dim lines = rows.Split("|"c)
+            For r = 0 To lines.Length - 1
+                Dim cells = lines(r).Split(";"c)
                 For c = 0 To cells.Length - 1
                     Dim cell = BitConverter.GetBytes(CShort(r)).Concat(BitConverter.GetBytes(CShort(c))).Concat(New Byte() {0, 0, 0})
                     If IsNumeric(cells(c)) Then
