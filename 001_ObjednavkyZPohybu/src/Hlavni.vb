@@ -139,7 +139,7 @@ Public Class Hlavni
         Activate()
     End Sub
 
-    Private Sub BOk_Click(sender As Object, e As EventArgs) Handles BKonec.Click
+    Private Sub BKonec_Click(sender As Object, e As EventArgs) Handles BKonec.Click
         Close()
     End Sub
 
