@@ -85,8 +85,6 @@ Public Class Hlavni
             .Columns.Add("dod", "Dodavatel")
             .Columns(5).Width = 180
             .Columns(5).ReadOnly = True
-            ' The LVVyber calls below pass the literal 5, so the supplier column must stay at
-            ' index 5 or the filter reads the wrong column.
             Dod = 5
             'Sloupeček ČÍS DOD
             .Columns.Add("cisDod", "Číslo dod.")
@@ -288,13 +286,13 @@ Public Class Hlavni
     Private Sub CHLBDod_SelectedValueChanged(sender As Object, e As EventArgs)
         ' Nyní již nevyužito 
         Dim lv As New LVWork
-        GVData = lv.LVVyber(GVData, 5, CHLBDod)
+        GVData = lv.LVVyber(GVData, Dod, CHLBDod)
     End Sub
 
     Private Sub CHLBDod_SelectedIndexChanged(sender As Object, e As EventArgs) Handles CHLBDod.SelectedIndexChanged
         If ChbOnly.Checked = True Then
             Dim lv As New LVWork
-            lv.LVVyber(GVData, 5, CHLBDod)
+            lv.LVVyber(GVData, Dod, CHLBDod)
         End If
     End Sub
 
@@ -308,12 +306,12 @@ Public Class Hlavni
             For i As Integer = 0 To CHLBDod.Items.Count - 1
                 CHLBDod.SetItemChecked(i, True)
             Next
-            lv.LVVyber(GVData, 5, CHLBDod)
+            lv.LVVyber(GVData, Dod, CHLBDod)
         Else
             For i As Integer = 0 To CHLBDod.Items.Count - 1
                 CHLBDod.SetItemChecked(i, False)
             Next
-            lv.LVVyber(GVData, 5, CHLBDod)
+            lv.LVVyber(GVData, Dod, CHLBDod)
         End If
 
     End Sub
@@ -325,19 +323,19 @@ Public Class Hlavni
             For i As Integer = 0 To CHLBDod.Items.Count - 1
                 CHLBDod.SetItemChecked(i, True)
             Next
-            lv.LVVyber(GVData, 5, CHLBDod)
+            lv.LVVyber(GVData, Dod, CHLBDod)
         Else
             For i As Integer = 0 To CHLBDod.Items.Count - 1
                 CHLBDod.SetItemChecked(i, False)
             Next
-            lv.LVVyber(GVData, 5, CHLBDod)
+            lv.LVVyber(GVData, Dod, CHLBDod)
         End If
     End Sub
 
     Private Sub ChbOnly_KeyUp(sender As Object, e As KeyEventArgs) Handles ChbOnly.KeyUp
         Dim lv As New LVWork
         If ChbOnly.Checked = True Then
-            lv.LVVyber(GVData, 5, CHLBDod)
+            lv.LVVyber(GVData, Dod, CHLBDod)
         Else
             ' Unchecking "Jen vybraní" reloads the full, unfiltered grid.
             lv.LVLoad(GVData)
@@ -347,7 +345,7 @@ Public Class Hlavni
     Private Sub ChbOnly_MouseClick(sender As Object, e As MouseEventArgs) Handles ChbOnly.MouseClick
         Dim lv As New LVWork
         If ChbOnly.Checked = True Then
-            lv.LVVyber(GVData, 5, CHLBDod)
+            lv.LVVyber(GVData, Dod, CHLBDod)
         Else
             lv.LVLoad(GVData)
         End If
