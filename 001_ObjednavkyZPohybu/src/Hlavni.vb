@@ -393,7 +393,7 @@ Public Class Hlavni
         End If
 
         'Ukončení Progressu
-        CType(prgs, Control).Hide()
+        prgs.Hide()
         Activate()
         If chyba = "" Then
             MessageBox.Show("Načtení dokončeno.", "Info", MessageBoxButtons.OK, MessageBoxIcon.Information)
@@ -412,7 +412,7 @@ Public Class Hlavni
 
         ' Nastavení defaultního skladu
         If p2dSkl.getlength(1) > 0 Then
-            For i As Object = 0 To p2dSkl.getlength(1) - 1
+            For i As Integer = 0 To p2dSkl.getlength(1) - 1
                 If p2dSkl(1, i) <> "" Then
                     CBSklad.Items.Add(p2dSkl(1, i))
                 End If
