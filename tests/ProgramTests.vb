@@ -70,7 +70,7 @@ Public Class ProgramTests
                                             zakazky = z
                                             chyba = ch
                                         End Sub
-            nacitac.f(p.Hlavni.PathPohoda, "", Pracoviste.Databaze, "uzivatel", "")
+            nacitac.NactiStrZak(p.Hlavni.PathPohoda, "", Pracoviste.Databaze, "uzivatel", "")
             Assert.True(p.Cekej(Function() strediska IsNot Nothing))
             Assert.Null(chyba)
             Assert.Equal({"1", "STR01", "Prodejna Praha", "2", "STR02", "E-shop"}, Enumerable.Range(0, 2).SelectMany(Function(i) {strediska(0, i), strediska(1, i), strediska(2, i)}))
@@ -78,7 +78,7 @@ Public Class ProgramTests
             ' A centre request that can't be written is still reported when the contracts load.
             Using New FileStream("xml/strediska.xml", FileMode.OpenOrCreate, FileAccess.Read, FileShare.None)
                 chyba = "?"
-                nacitac.f(p.Hlavni.PathPohoda, "", Pracoviste.Databaze, "uzivatel", "")
+                nacitac.NactiStrZak(p.Hlavni.PathPohoda, "", Pracoviste.Databaze, "uzivatel", "")
                 Assert.True(p.Cekej(Function() chyba <> "?"))
             End Using
             Assert.StartsWith("Import neproběhl: strediska", chyba)

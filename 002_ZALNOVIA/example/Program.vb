@@ -63,7 +63,7 @@ Module Program
                 PrintTriples("contract", contracts)
                 done.Set()
             End Sub
-        reader.f(pohodaDir, ic, database, user, password)
+        reader.NactiStrZak(pohodaDir, ic, database, user, password)
         done.WaitOne()
     End Sub
 

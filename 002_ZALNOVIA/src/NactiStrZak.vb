@@ -10,8 +10,8 @@ Public Class NactiStrZak
     Private kontrXml As New KontrolaXml
     Public Event DejData(strediska As Object, zakazky As Object, ok As String)
 
-    Public Sub f(pathPohoda As String, icZak As String, database As String,
-                         nameUziv As String, passUziv As String)
+    Public Sub NactiStrZak(pathPohoda As String, icZak As String, database As String,
+                           nameUziv As String, passUziv As String)
         ' With an empty path the worker is never started, and DejData is never raised.
         If pathPohoda = "" Then
         Else
