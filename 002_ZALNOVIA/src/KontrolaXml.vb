@@ -70,17 +70,16 @@ Public Class KontrolaXml
                 End If
             End If
 
-            Dim kx As New KontrolaXml
             Dim ch As String = ""
             If doData Then
-                ch = kx.kontrolaXmlout(System.IO.Directory.GetCurrentDirectory + "/data/" + xlName + ".xml")
+                ch = kontrolaXmlout(System.IO.Directory.GetCurrentDirectory + "/data/" + xlName + ".xml")
             Else
-                ch = kx.kontrolaXmlout(System.IO.Directory.GetCurrentDirectory + "/xml/response/" + xlName + ".xml")
+                ch = kontrolaXmlout(System.IO.Directory.GetCurrentDirectory + "/xml/response/" + xlName + ".xml")
             End If
 
             ' Err is set only on an error or an exception, so a successful import returns Nothing
             ' rather than "".
-            If ch <> "" Then Err = "Import neproběhl: " + xlName + Chr(13) + Chr(10) + ch
+            If ch <> "" Then Err = "Import neproběhl: " + xlName + vbCrLf + ch
 
         Catch ex As Exception
             Err = "Import neproběhl: " + xlName + " " + ex.Message
