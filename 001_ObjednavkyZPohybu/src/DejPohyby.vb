@@ -25,26 +25,26 @@ Public Class DejPohyby
     End Sub
 
     Private Sub BGW5_DoWork(sender As Object, e As System.ComponentModel.DoWorkEventArgs) Handles BGW5.DoWork
-        Dim a As Object() = e.Argument
-        Dim kody As String() = a(6).Split(";")
+        Dim param As Object() = e.Argument
+        Dim kody As String() = param(6).Split(";")
         Dim prodano As New Dictionary(Of String, Double)
         Dim pohyby As New List(Of DataPohybu)
         Dim chyba As String = ""
-        For d As Integer = 0 To a(7) - 1
+        For d As Integer = 0 To param(7) - 1
             Dim nazevImportu As String = "pohyby" & kody(d)
             Try
-                Using wr As XmlWriter = NovyDataPack(nazevImportu, a(1))
+                Using wr As XmlWriter = NovyDataPack(nazevImportu, param(1))
                     ZacniSeznam(wr, "lst", "Movement", "movementVersion", "requestMovement")
                     wr.WriteStartElement("ftr", "filter", Nothing)
-                    wr.WriteElementString("ftr", "dateFrom", Nothing, CDate(a(8)).ToString("yyyy-MM-dd"))
-                    wr.WriteElementString("ftr", "dateTill", Nothing, CDate(a(9)).ToString("yyyy-MM-dd"))
+                    wr.WriteElementString("ftr", "dateFrom", Nothing, CDate(param(8)).ToString("yyyy-MM-dd"))
+                    wr.WriteElementString("ftr", "dateTill", Nothing, CDate(param(9)).ToString("yyyy-MM-dd"))
                     wr.WriteElementString("ftr", "agenda", Nothing, kody(d))
                     wr.WriteStartElement("ftr", "storage", Nothing)
-                    wr.WriteElementString("typ", "ids", Nothing, a(5))
+                    wr.WriteElementString("typ", "ids", Nothing, param(5))
                     wr.WriteEndDocument()
                 End Using
-                kontrXml.DejIni(nazevImportu, a(2))
-                chyba = kontrXml.VolejPohodu(nazevImportu, a(0), a(3), a(4), False)
+                kontrXml.DejIni(nazevImportu, param(2))
+                chyba = kontrXml.VolejPohodu(nazevImportu, param(0), param(3), param(4), False)
                 If chyba <> "" Then Exit For
                 Using reader As XmlReader = XmlReader.Create(Directory.GetCurrentDirectory() & "/xml/response/" & nazevImportu & ".xml")
                     Dim prvek As String = ""
@@ -81,8 +81,8 @@ Public Class DejPohyby
             End Try
         Next
 
-        Dim zasoby As List(Of DataZasoby) = a(10)
-        Dim p2dAdresa As Object = a(11)
+        Dim zasoby As List(Of DataZasoby) = param(10)
+        Dim p2dAdresa As Object = param(11)
         For Each kod In prodano.Keys
             Dim poh As New DataPohybu With {.KodZas = kod, .Prodano = prodano(kod)}
             Dim zas As DataZasoby = zasoby.Find(Function(z) z.Kod = kod)
