@@ -285,9 +285,9 @@ Public Class Nastaveni
 
         toolTip1.SetToolTip(Me.BOk, "Ukončí a uloží nastavení.")
 
-        Dim [In] As New ZpracNast
-        RozdelIni([In].LoadIni(Hide_Sql))
-        RozdelNast([In].LoadNast())
+        Dim zpIn As New ZpracNast
+        RozdelIni(zpIn.LoadIni(Hide_Sql))
+        RozdelNast(zpIn.LoadNast())
         ' CheckedChanged fires only when the value changes. Loading False into an unchecked box
         ' raises no event, so the enabled state is set here explicitly.
         If ChBNeMicrosoftPass.Checked = True Then
