@@ -82,8 +82,8 @@ Public Class LoadFile
     ''' </summary>
     Private Sub KillExcelProcess()
         Try
-            Dim etname As Process() = System.Diagnostics.Process.GetProcessesByName("EXCEL")
-            For Each p As Process In etname
+            Dim excelProcesses As Process() = System.Diagnostics.Process.GetProcessesByName("EXCEL")
+            For Each p As Process In excelProcesses
                 p.Kill()
             Next
         Catch ex As Exception
